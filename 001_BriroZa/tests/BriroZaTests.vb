@@ -8,10 +8,16 @@ Imports BriroZa
 ''' has a settings file of its own.
 ''' </summary>
 Public Class BriroZaTests
+    Implements IDisposable
+
     Private Const OtherKey As String = "AbCdEfGhIjKlMnOpQrStUvWxYz012345"
 
     Public Sub New()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Environment.GetEnvironmentVariable("XDG_DATA_HOME"), True)
     End Sub
 
     Private Shared Function Settings() As String
