@@ -87,10 +87,6 @@ int GetPrivateProfileStringA(const char *section, const char *key, const char *d
         if (!header(s, n, section, &in) && in && entry(s, n, key, &found, &len))
             break;
     }
-    if (size == 0) {
-        free(data);
-        return 0;
-    }
     if (len > size - 1)
         len = size - 1;
     memcpy(buffer, found, len);
