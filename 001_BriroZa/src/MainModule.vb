@@ -32,7 +32,7 @@ Module MainModule
         ' which reaches the caller.
         Dim baResponse() As Byte = webClient.UploadValues(szBaseURL, nameValueCollection)
 
-        Dim szResponse As String = System.Text.Encoding.ASCII.GetString(baResponse)
+        Dim szResponse As String = System.Text.Encoding.UTF8.GetString(baResponse)
 
         ' Now parse it into our return array.
         Dim szReturnData(2) As String
@@ -88,7 +88,7 @@ Module MainModule
 
         Dim baResponse() As Byte = webClient.UploadValues(szBaseURL, nameValueCollection)
 
-        Dim szRespData As String = System.Text.Encoding.ASCII.GetString(baResponse)
+        Dim szRespData As String = System.Text.Encoding.UTF8.GetString(baResponse)
 
         ' Now just return the entire response string.
         Dim szReturnData(2) As String
@@ -120,7 +120,7 @@ Module MainModule
 
         Dim baResponse() As Byte = webClient.UploadValues(szBaseURL, nameValueCollection)
 
-        szRespData = System.Text.Encoding.ASCII.GetString(baResponse)
+        szRespData = System.Text.Encoding.UTF8.GetString(baResponse)
 
         Return szRespData
 

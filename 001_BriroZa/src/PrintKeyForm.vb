@@ -110,11 +110,15 @@ Public Class PrintKeyForm
 
                 Dim bURL As String = "https://api.fax-gateway.example/httpsfax.php"
                 Dim client As New WebClient
-                ' A network failure or an HTTP error status raises a WebException here rather than
-                ' reaching the error message below.
-                Dim arrResponse() As Byte = client.UploadValues(bURL, data)
-                ' ASCII decoding turns any byte above 127 into "?".
-                Dim strResponse As String = System.Text.Encoding.ASCII.GetString(arrResponse)
+                Dim strResponse As String
+                ' A network failure or an HTTP error status raises a WebException, whose message is
+                ' then shown as the error below.
+                Try
+                    Dim arrResponse() As Byte = client.UploadValues(bURL, data)
+                    strResponse = System.Text.Encoding.UTF8.GetString(arrResponse)
+                Catch ex As WebException
+                    strResponse = ex.Message
+                End Try
 
                 ' Success is recognised only by a response starting with "PC: ". Any other text,
                 ' including an empty reply, is shown to the user as the error.
@@ -174,7 +178,12 @@ Public Class PrintKeyForm
                    MsgBoxStyle.Information,
                    "SELNORA Printer")
         Else
-            Dim ValidationResults() As String = validateAPIKey(APIKey_Value)
+            Dim ValidationResults() As String
+            Try
+                ValidationResults = validateAPIKey(APIKey_Value)
+            Catch ex As WebException
+                ValidationResults = {"3", ex.Message}
+            End Try
 
             ' This handler treats "1" as valid and "2" as invalid. Any other first element means
             ' element 1 is read as the error text, so the result must then have at least two

@@ -6,8 +6,13 @@ Public Class SettingsForm
     Private Sub SettingsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim APIKey_Value As String = ReadSetting("APIKey", 33)
 
-        chkNotify.Text = getEmailAddress(APIKey_Value)
-        Dim TagNumbers() As String = getFaxTagNumbers(APIKey_Value)
+        Dim TagNumbers() As String
+        Try
+            chkNotify.Text = getEmailAddress(APIKey_Value)
+            TagNumbers = getFaxTagNumbers(APIKey_Value)
+        Catch ex As Net.WebException
+            TagNumbers = {"2", ex.Message}
+        End Try
         If String.Equals(TagNumbers(0), "2") Then
             Dim Msg As String = "An error occurred while attempting" & vbCrLf
             Msg += "to get the fax tag numbers as follows:" & vbCrLf & vbCrLf

@@ -33,8 +33,8 @@ Public Class BriroZaTests
         Return Form.Controls.Find(Name, True)(0)
     End Function
 
-    ''' <summary>Clicks the button and returns the text of the message box that it shows, closed.</summary>
-    Private Shared Function Click(ByVal Form As Form, ByVal Name As String) As String
+    ''' <summary>Does the step and returns the text of the message box that it shows, closed.</summary>
+    Private Shared Function Message(ByVal [Step] As Action) As String
         Dim Text As String = Nothing
         Dim Timer As New Timer With {.Interval = 100}
         AddHandler Timer.Tick,
@@ -46,10 +46,28 @@ Public Class BriroZaTests
                 End If
             End Sub
         Timer.Start()
-        CType(Field(Form, Name), Button).PerformClick()
-        Timer.Stop()
+        Try
+            [Step]()
+        Finally
+            Timer.Stop()
+        End Try
         Return Text
     End Function
+
+    Private Shared Function Click(ByVal Form As Form, ByVal Name As String) As String
+        Return Message(Sub() CType(Field(Form, Name), Button).PerformClick())
+    End Function
+
+    ''' <summary>Does the step with the fax service out of reach: requests go through a closed port.</summary>
+    Private Shared Sub Offline(ByVal [Step] As Action)
+        Dim Proxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9")
+        Try
+            [Step]()
+        Finally
+            Net.WebRequest.DefaultWebProxy = Proxy
+        End Try
+    End Sub
 
     Private Shared Function Generate(ByVal Login As String, ByVal Company As String, ByVal Password As String, ByVal Password2 As String) As String
         Using Form As New PrintKeyForm
@@ -122,10 +140,13 @@ Public Class BriroZaTests
     End Sub
 
     <Fact>
-    Public Sub GenerateKeyShowsTheServicesReplyForAWrongPassword()
+    Public Sub GenerateKeyShowsTheServicesReplyForAWrongPasswordOrTheFailureToReachIt()
         Dim Answer As String = Generate("alice", "1001", "wrong", "wrong")
 
         Assert.Contains("to generate the key as follows:" & vbCrLf & vbCrLf & "ERR: ", Answer)
+        Assert.EndsWith("|", Answer)
+        Offline(Sub() Answer = Generate("alice", "1001", "alice-pass", "alice-pass"))
+        Assert.Contains("to generate the key as follows:", Answer)
         Assert.EndsWith("|", Answer)
         Assert.Equal("", Settings())
     End Sub
@@ -142,6 +163,7 @@ Public Class BriroZaTests
 
         StoreKey(New String("-"c, 32))
         Assert.Contains("to validate the key as follows:" & vbCrLf & vbCrLf & "ERR: ", Validate())
+        Offline(Sub() Assert.Contains("to validate the key as follows:", Validate()))
     End Sub
 
     <Fact>
@@ -192,6 +214,12 @@ Public Class BriroZaTests
             Assert.Equal({"201", "(555) 123-4567", "Ann Annie ONeil", "Cover", "Invoice", "Please see the invoice."},
                          {"cmbTagNumber", "txtFaxNo", "txtRecipName", "txtCoverName", "txtCoverRegarding", "txtCoverText"}.Select(Function(n) Field(Form, n).Text))
         End Using
+        Offline(Sub()
+                    Using Form As New SettingsForm
+                        Assert.Contains("to get the fax tag numbers as follows:", Message(AddressOf Form.Show))
+                        Assert.Equal("(555) 123-4567", Field(Form, "txtFaxNo").Text)
+                    End Using
+                End Sub)
     End Sub
 
     <Fact>
