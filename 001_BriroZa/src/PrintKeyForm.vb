@@ -17,7 +17,7 @@ Public Class PrintKeyForm
     ByVal lpKeyName As String,
     ByVal lpDefault As Integer, ByVal lpFileName As String) As Integer
 
-    Private Declare Function WritePrivateProfileString Lib "Kernel32" Alias "WritePrivateProfileStringA" (
+    Declare Function WritePrivateProfileString Lib "Kernel32" Alias "WritePrivateProfileStringA" (
     ByVal lpAppName As String, ByVal lpKeyName As String,
     ByVal lpValue As String, ByVal lpFileName As String) As Long
 

@@ -1,8 +1,4 @@
 Public Class SettingsForm
-    Private Declare Function WritePrivateProfileString Lib "Kernel32" Alias "WritePrivateProfileStringA" (
-    ByVal lpAppName As String, ByVal lpKeyName As String,
-    ByVal lpValue As String, ByVal lpFileName As String) As Long
-
     Private Sub SettingsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim APIKey_Value As String = ReadSetting("APIKey", 33)
 
@@ -64,14 +60,14 @@ Public Class SettingsForm
 
             Dim AppPath As String = getIniFilePath()
             Dim Section_Name As String = "BriroZa"
-            WritePrivateProfileString(Section_Name, "usenotify", usenotify, AppPath)
-            WritePrivateProfileString(Section_Name, "tagnumber", tagnumber, AppPath)
-            WritePrivateProfileString(Section_Name, "usecover", usecover, AppPath)
-            WritePrivateProfileString(Section_Name, "faxno", faxno, AppPath)
-            WritePrivateProfileString(Section_Name, "recipname", recipname, AppPath)
-            WritePrivateProfileString(Section_Name, "covername", covername, AppPath)
-            WritePrivateProfileString(Section_Name, "coverregarding", coverregarding, AppPath)
-            WritePrivateProfileString(Section_Name, "covertext", covertext, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "usenotify", usenotify, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "tagnumber", tagnumber, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "usecover", usecover, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "faxno", faxno, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "recipname", recipname, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "covername", covername, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "coverregarding", coverregarding, AppPath)
+            PrintKeyForm.WritePrivateProfileString(Section_Name, "covertext", covertext, AppPath)
 
             If faxno.Length >= 10 Then
                 txtFaxNo.Text = formatPhoneString(faxno)
